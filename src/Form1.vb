@@ -162,8 +162,8 @@ Public Class Form1
 
     'Handels click on the connect button
     Private Sub bt_connect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_connect.Click
-        Dim endpoint As New IPEndPoint(IPAddress.Parse(tb_ip.Text), Val(tb_port.Text))
         If tb_ip.Text <> "" And tb_port.Text <> "" Then
+            Dim endpoint As New IPEndPoint(IPAddress.Parse(tb_ip.Text), Val(tb_port.Text))
             TCP_client = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
             ' Connect stays disabled until disconnect_enable runs, so a second socket cannot
             ' be opened while one is connecting.
