@@ -103,6 +103,8 @@ Public Class Form1
     Dim TCP_client As Socket
     Dim connection_ar As IAsyncResult
     Dim receivebuffer(511) As Byte
+    ' The number of bytes in receivebuffer that are not parsed yet.
+    Dim received As Integer
 
     ''' <summary>
     ''' This is written by callback_readdata on a socket thread and read by form_update on the
@@ -163,15 +165,18 @@ Public Class Form1
     'Handels click on the connect button
     Private Sub bt_connect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_connect.Click
         If tb_ip.Text <> "" And tb_port.Text <> "" Then
-            Dim endpoint As New IPEndPoint(IPAddress.Parse(tb_ip.Text), Val(tb_port.Text))
             TCP_client = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
             ' Connect stays disabled until disconnect_enable runs, so a second socket cannot
             ' be opened while one is connecting.
             bt_connect.Enabled = False
 
             Try
+                Dim endpoint As New IPEndPoint(IPAddress.Parse(tb_ip.Text), Val(tb_port.Text))
                 TCP_client.BeginConnect(endpoint, AddressOf callback_connect, TCP_client)
             Catch ex As Exception
+                ' An address or port that is not valid, or a connect that cannot start, closes
+                ' the socket and switches the form back.
+                closeconnections()
             End Try
         End If
     End Sub
@@ -185,6 +190,7 @@ Public Class Form1
 
         Try
             TCP_client.EndConnect(ar)
+            received = 0
             ' The receive is posted before the first message is sent, so the device's reply to
             ' the options message goes to callback_readdata.
             TCP_client.BeginReceive(receivebuffer, 0, 512, SocketFlags.None, AddressOf callback_readdata, TCP_client)
@@ -222,100 +228,108 @@ Public Class Form1
             If count = 0 Then
                 closeconnections()
             Else
-                Try
-                    TCP_client.BeginReceive(receivebuffer, 0, 512, SocketFlags.None, AddressOf callback_readdata, TCP_client)
-                Catch ex As Exception
-                    closeconnections()
-                End Try
-
+                received += count
                 Dim handle As GCHandle
                 ' The buffer is pinned so its address stays fixed while PtrToStructure reads
-                ' it. Every completed receive is parsed as one message starting at byte 0.
+                ' it. Each complete message is parsed at byte 0 and then removed, so a receive
+                ' may hold several messages, and the start of one waits there for its rest.
                 handle = GCHandle.Alloc(receivebuffer, GCHandleType.Pinned)
 
                 Dim sd As New structEADriver
-                ' Only the header is read first. StructType then selects which structure is
-                ' read over the same bytes.
-                sd = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), sd.GetType()), structEADriver)
+                Do While received >= 8
+                    ' Only the header is read first. StructType then selects which structure is
+                    ' read over the same bytes.
+                    sd = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), sd.GetType()), structEADriver)
+                    If sd.StructLength < 8 Or received < sd.StructLength Then Exit Do
 
-                'In this section we check all specific data
-                Select Case sd.StructType
-                    ' These replies update only the inputs. Bit 0 is input 0 and bit 1 is
-                    ' input 1. For example, a Value of 3 sets both and a Value of 2 sets only
-                    ' input 1.
-                    Case &H8 'pstruct_Lan_WriteRegister
-                        Dim structToRead As New structWriteRegister
-                        structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structWriteRegister)
+                    'In this section we check all specific data
+                    Select Case sd.StructType
+                        ' These replies update only the inputs. Bit 0 is input 0 and bit 1 is
+                        ' input 1. For example, a Value of 3 sets both and a Value of 2 sets only
+                        ' input 1.
+                        Case &H8 'pstruct_Lan_WriteRegister
+                            Dim structToRead As New structWriteRegister
+                            structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structWriteRegister)
 
-                        If (structToRead.Value And 1) = 1 Then
-                            IOState.inputstate0 = True
-                        Else
-                            IOState.inputstate0 = False
-                        End If
+                            If (structToRead.Value And 1) = 1 Then
+                                IOState.inputstate0 = True
+                            Else
+                                IOState.inputstate0 = False
+                            End If
 
-                        If (structToRead.Value And 2) = 2 Then
-                            IOState.inputstate1 = True
-                        Else
-                            IOState.inputstate1 = False
-                        End If
+                            If (structToRead.Value And 2) = 2 Then
+                                IOState.inputstate1 = True
+                            Else
+                                IOState.inputstate1 = False
+                            End If
 
-                    ' This reply carries inputs and outputs together. For example, InputValue
-                    ' 2 and OutputValue 1 mean input 1 on and output 0 on.
-                    Case &H31 'pstruct_Lan_ReadRegisterStatus
-                        Dim structToRead As New structRegisterState
-                        structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structRegisterState)
+                        ' This reply carries inputs and outputs together. For example, InputValue
+                        ' 2 and OutputValue 1 mean input 1 on and output 0 on.
+                        Case &H31 'pstruct_Lan_ReadRegisterStatus
+                            Dim structToRead As New structRegisterState
+                            structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structRegisterState)
 
-                        If (structToRead.InputValue And 1) = 1 Then
-                            IOState.inputstate0 = True
-                        Else
-                            IOState.inputstate0 = False
-                        End If
+                            If (structToRead.InputValue And 1) = 1 Then
+                                IOState.inputstate0 = True
+                            Else
+                                IOState.inputstate0 = False
+                            End If
 
-                        If (structToRead.InputValue And 2) = 2 Then
-                            IOState.inputstate1 = True
-                        Else
-                            IOState.inputstate1 = False
-                        End If
+                            If (structToRead.InputValue And 2) = 2 Then
+                                IOState.inputstate1 = True
+                            Else
+                                IOState.inputstate1 = False
+                            End If
 
-                        If (structToRead.OutputValue And 1) = 1 Then
-                            IOState.outputstate0 = True
-                        Else
-                            IOState.outputstate0 = False
-                        End If
+                            If (structToRead.OutputValue And 1) = 1 Then
+                                IOState.outputstate0 = True
+                            Else
+                                IOState.outputstate0 = False
+                            End If
 
-                        If (structToRead.OutputValue And 2) = 2 Then
-                            IOState.outputstate1 = True
-                        Else
-                            IOState.outputstate1 = False
-                        End If
+                            If (structToRead.OutputValue And 2) = 2 Then
+                                IOState.outputstate1 = True
+                            Else
+                                IOState.outputstate1 = False
+                            End If
 
-                    Case &HB4 ' pstruct_Lan_ReadCounter
-                        Dim structToRead As New structCounter
-                        structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structCounter)
+                        Case &HB4 ' pstruct_Lan_ReadCounter
+                            Dim structToRead As New structCounter
+                            structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structCounter)
 
-                        ' Only index 0 and index 1 are stored. Any other index changes
-                        ' nothing.
-                        If structToRead.CounterIndex = 0 Then
-                            IOState.countervalue0 = structToRead.CounterValue.ToString
-                        End If
+                            ' Only index 0 and index 1 are stored. Any other index changes
+                            ' nothing.
+                            If structToRead.CounterIndex = 0 Then
+                                IOState.countervalue0 = structToRead.CounterValue.ToString
+                            End If
 
-                        If structToRead.CounterIndex = 1 Then
-                            IOState.countervalue1 = structToRead.CounterValue.ToString
-                        End If
+                            If structToRead.CounterIndex = 1 Then
+                                IOState.countervalue1 = structToRead.CounterValue.ToString
+                            End If
 
-                    Case &HB5 'pstruct_Lan_ReadAllCounter
-                        Dim structToRead As New structAllCounter
-                        structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structAllCounter)
+                        Case &HB5 'pstruct_Lan_ReadAllCounter
+                            Dim structToRead As New structAllCounter
+                            structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structAllCounter)
 
-                        IOState.countervalue0 = structToRead.CounterValue0.ToString
-                        IOState.countervalue1 = structToRead.CounterValue1.ToString
+                            IOState.countervalue0 = structToRead.CounterValue0.ToString
+                            IOState.countervalue1 = structToRead.CounterValue1.ToString
 
-                End Select
+                    End Select
+
+                    received -= sd.StructLength
+                    Array.Copy(receivebuffer, sd.StructLength, receivebuffer, 0, received)
+                Loop
+                handle.Free()
 
                 'Update Form
                 Me.Invoke(formupdate)
 
-                handle.Free()
+                ' The next receive starts after the bytes still kept, once parsing is done.
+                Try
+                    TCP_client.BeginReceive(receivebuffer, received, 512 - received, SocketFlags.None, AddressOf callback_readdata, TCP_client)
+                Catch ex As Exception
+                    closeconnections()
+                End Try
             End If
         End If
     End Sub
@@ -464,7 +478,7 @@ Public Class Form1
         pstruct.Start_1 = 0
         pstruct.Start_2 = 0
         pstruct.StructType = &HB1 'ReadAllcounter
-        pstruct.StructLength = 10
+        pstruct.StructLength = 8
 
         Dim str As IntPtr
         str = Marshal.AllocHGlobal(Marshal.SizeOf(pstruct))
@@ -505,7 +519,7 @@ Public Class Form1
         pstruct.Start_1 = 0
         pstruct.Start_2 = 0
         pstruct.StructType = &HC1 'ClearAllcounter
-        pstruct.StructLength = 10
+        pstruct.StructLength = 8
 
         Dim str As IntPtr
         str = Marshal.AllocHGlobal(Marshal.SizeOf(pstruct))
@@ -538,7 +552,7 @@ Public Class Form1
             pstruct.Start_1 = 0
             pstruct.Start_2 = 0
             pstruct.StructType = &HB1 'ReadAllcounter
-            pstruct.StructLength = 10
+            pstruct.StructLength = 8
 
             Dim str As IntPtr
             str = Marshal.AllocHGlobal(Marshal.SizeOf(pstruct))
@@ -550,8 +564,8 @@ Public Class Form1
 
     Private Sub tb_interval_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tb_interval.TextChanged
         ' Val reads the leading number of the text. For example, "500ms" gives 500 and the
-        ' timer then ticks every 500 ms.
-        Timer_polling.Interval = Val(tb_interval.Text)
+        ' timer then ticks every 500 ms. An empty box or 0 keeps the last interval.
+        If Val(tb_interval.Text) > 0 Then Timer_polling.Interval = Val(tb_interval.Text)
     End Sub
 
     Private Sub bt_disconnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_disconnect.Click

@@ -101,7 +101,12 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ConnectWithEmptyIpOrNothingListeningStaysDisconnected()
+    Public Sub ConnectWithEmptyOrInvalidIpOrNothingListeningStaysDisconnected()
+        Click("bt_connect")
+        Assert.Equal("No Connection", Status())
+        Assert.True(Find(Of Button)("bt_connect").Enabled)
+
+        Find(Of TextBox)("tb_ip").Text = "abc"
         Click("bt_connect")
         Assert.Equal("No Connection", Status())
         Assert.True(Find(Of Button)("bt_connect").Enabled)
@@ -220,6 +225,8 @@ Public Class Form1Tests
     <Fact>
     Public Sub PollingFollowsTheDeviceWithoutClicks()
         ConnectToDevice()
+        ' An empty box, as on the way from one number to another, keeps the last interval.
+        Find(Of TextBox)("tb_interval").Text = ""
         Find(Of TextBox)("tb_interval").Text = "50"
         Find(Of CheckBox)("cb_input_polling").Checked = True
         Find(Of CheckBox)("cb_counter_polling").Checked = True
