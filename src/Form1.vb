@@ -300,19 +300,19 @@ Public Class Form1
                             ' Only index 0 and index 1 are stored. Any other index changes
                             ' nothing.
                             If structToRead.CounterIndex = 0 Then
-                                IOState.countervalue0 = structToRead.CounterValue.ToString
+                                IOState.countervalue0 = structToRead.CounterValue
                             End If
 
                             If structToRead.CounterIndex = 1 Then
-                                IOState.countervalue1 = structToRead.CounterValue.ToString
+                                IOState.countervalue1 = structToRead.CounterValue
                             End If
 
                         Case &HB5 'pstruct_Lan_ReadAllCounter
                             Dim structToRead As New structAllCounter
                             structToRead = CType(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), structToRead.GetType()), structAllCounter)
 
-                            IOState.countervalue0 = structToRead.CounterValue0.ToString
-                            IOState.countervalue1 = structToRead.CounterValue1.ToString
+                            IOState.countervalue0 = structToRead.CounterValue0
+                            IOState.countervalue1 = structToRead.CounterValue1
 
                     End Select
 
